@@ -183,6 +183,8 @@ Public Class MainForm
 					' to Long.
 					lvi.Tag = dr.GetFieldValue(0).ToString
 					lvi.Checked = False
+					' Without this the Status and Batch Class colours below are not drawn.
+					lvi.UseItemStyleForSubItems = False
 					lvi.SubItems.Add(dr.GetFieldValue(1).ToString)
 					lvi.SubItems.Add(Me.ListView1.Groups.Item(dr.GetFieldValue(2).ToString).Header)
 					' The description and both colours come from the same state code. States 4 and
