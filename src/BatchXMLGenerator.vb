@@ -289,9 +289,8 @@ Module BatchXMLGenerator
                     End Try
                     xPPCSS.Value = xDR.GetFieldValue(2).ToString
                     Try
-                        ' When the extended value can be read, it replaces the base value instead
-                        ' of being added to it. If it cannot be read, the base value stays.
-                        xPPCSS.Value = xDR.GetFieldValue(3).ToString
+                        ' The extended value, when it can be read, is appended to the base value.
+                        xPPCSS.Value &= xDR.GetFieldValue(3).ToString
                     Catch
                     End Try
 
@@ -606,9 +605,8 @@ Module BatchXMLGenerator
                     xDCSS.Name = xdr.GetFieldValue(1).ToString
                     xDCSS.Value = xdr.GetFieldValue(2).ToString
                     Try
-                        ' Like page strings, the extended value replaces the base value when it
-                        ' can be read.
-                        xDCSS.Value = xdr.GetFieldValue(3).ToString
+                        ' Like page strings, the extended value is appended to the base value.
+                        xDCSS.Value &= xdr.GetFieldValue(3).ToString
                     Catch ex As Exception
                     End Try
                     DocumentCSS.Add(xDCSS)
@@ -846,8 +844,8 @@ Module BatchXMLGenerator
                     Dim vValue As Object
                     vValue = "" & dr.GetFieldValue(1)
                     Try
-                        ' The extension is appended to the base value, unlike page and document
-                        ' strings where it replaces it.
+                        ' The extension is appended to the base value, as for page and document
+                        ' strings.
                         vValue = vValue & ("" & dr.GetFieldValue(2)) 'Possible extended value
                     Catch
 

@@ -37,6 +37,7 @@ Friend Module UI
                          _BatchDBFolder = Nothing
                          If _BatchCatConnection IsNot Nothing Then _BatchCatConnection.Close()
                          _BatchCatConnection = App.Application.KofaxCaptureWorkspace.GetACSystemConnection()
+                         _BatchCatConnection.Open()
                          body()
                          done.SetResult(True)
                      Catch ex As Exception

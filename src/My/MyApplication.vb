@@ -10,6 +10,17 @@ Partial Class MyApplication
     ''' </summary>
     Public WithEvents AppDom As System.AppDomain = System.AppDomain.CurrentDomain
 
+    ''' <summary>
+    ''' Each thread has its own My.Application, and each Log opens the log file for itself. One
+    ''' shared Log lets the worker threads write to the file that the UI thread's Log holds open.
+    ''' </summary>
+    Private Shared ReadOnly SharedLog As New Logging.Log
+    Public Shadows ReadOnly Property Log As Logging.Log
+        Get
+            Return SharedLog
+        End Get
+    End Property
+
     Public Property BatchCatConnection As Kofax.IKfxDb.IKfxConnection
         Get
             ' Opens only a connection this getter creates. One assigned through the setter or in
