@@ -1,10 +1,14 @@
 Imports System.IO
-Imports System.Xml
+Imports Kofax.KfxDb
 Imports AppResources = KC_Batch_Removal_and_Export_Utility.My.Resources.Resources
 
 Public Class ProcessTests
 
     Private ReadOnly Backup As String = Path.Combine(UI.ServerPath & "Backup")
+
+    Private Function Items(ByVal form As MainForm) As String()
+        Return form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+    End Function
 
     Private Sub Tick(ByVal form As MainForm, ParamArray ids As String())
         For Each item As ListViewItem In form.ListView1.Items
@@ -33,13 +37,118 @@ Public Class ProcessTests
                                      Dim messages As List(Of String) = Process(form, DialogResult.Yes)
                                      Assert.Equal({AppResources.TheBackupFolderDoesNotExistCreateIt}, messages)
                                      Assert.Equal("Operation Completed", form.ToolStripStatusLabel1.Text)
+                                     Assert.Equal(2, form.ToolStripProgressBar1.Value)
                                      Assert.True(File.Exists(Path.Combine(Backup, "0000001A", "400", "250.TIF")))
                                      Assert.True(File.Exists(Path.Combine(Backup, "0000001A.OCR", "00000001.OCR")))
                                      Assert.True(File.Exists(Path.Combine(Backup, "000000FF.XML")))
                                      Assert.Equal(Not batchesInCatalog, File.Exists(Path.Combine(Backup, "0000001A.mdb")))
-                                     Assert.Equal({"27", "28", "29", "30"}, form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))
+                                     Assert.Equal({"27", "28", "29", "30"}, Items(form).OrderBy(Function(t) t))
                                      Assert.False(Directory.Exists(Path.Combine(UI.ServerPath, "Images", "0000001A")))
                                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProcessChecksItsOptionsBeforeItStarts()
+        UI.Run(True, Sub()
+                         If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
+                         Dim form As MainForm = UI.MainForm()
+                         form.chkBackupBatchImages.Checked = True
+                         form.txtBatchDatabaseFolder.Text = ""
+                         Tick(form, "26")
+                         Assert.Equal({AppResources.PleaseSelectABackupFolder}, Process(form, DialogResult.OK))
+                         form.txtBatchDatabaseFolder.Text = Backup
+                         Assert.Equal({AppResources.TheBackupFolderDoesNotExistCreateIt, AppResources.ProcessNotPerformedSinceTheBackupFolderIsR}, Process(form, DialogResult.No))
+                         Assert.False(Directory.Exists(Backup))
+                         Dim xmlFolder As String = Path.Combine(Backup, "xml")
+                         Directory.CreateDirectory(Backup)
+                         form.chkCreateBatchXMLFiles.Checked = True
+                         form.txtXMLCreateFolder.Text = xmlFolder
+                         Assert.Equal({String.Format(AppResources.TheXMLAutoImportFolderX0DoesNotExistCreate, xmlFolder), String.Format(AppResources.ProcessNotPerformedSinceTheXMLAutoImportFo, xmlFolder)}, Process(form, DialogResult.No))
+                         Assert.False(Directory.Exists(xmlFolder))
+                         form.chkBackupBatchImages.Checked = False
+                         Tick(form)
+                         Assert.Equal({AppResources.NoBatchesToProcess}, Process(form, DialogResult.OK))
+                         Assert.Equal(6, form.ListView1.Items.Count)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PreservedBatchesStayAndTheirXmlGoesToTheOtherFolder()
+        UI.Run(True, Sub()
+                         If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
+                         Dim xmlFolder As String = Path.Combine(Backup & "Xml")
+                         If Directory.Exists(xmlFolder) Then Directory.Delete(xmlFolder, True)
+                         Dim form As MainForm = UI.MainForm()
+                         form.chkBackupBatchImages.Checked = True
+                         form.txtBatchDatabaseFolder.Text = Backup
+                         form.chkCreateBatchXMLFiles.Checked = True
+                         form.txtXMLCreateFolder.Text = xmlFolder
+                         form.chkPreserveBatches.Checked = True
+                         Tick(form, "27")
+                         Assert.Equal(2, Process(form, DialogResult.Yes).Count)
+                         Assert.True(File.Exists(Path.Combine(xmlFolder, "0000001B.XML")))
+                         Assert.False(File.Exists(Path.Combine(Backup, "0000001B.XML")))
+                         Assert.True(File.Exists(Path.Combine(Backup, "0000001B", "200", "10.TIF")))
+                         Assert.Contains("27", Items(form))
+                         Assert.True(Directory.Exists(Path.Combine(UI.ServerPath, "Images", "0000001B")))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutImageBackupProcessOnlyRemovesTheTickedBatches()
+        UI.Run(False, Sub()
+                          If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
+                          Dim form As MainForm = UI.MainForm()
+                          form.txtBatchDatabaseFolder.Text = Backup
+                          Tick(form, "30")
+                          Assert.Empty(Process(form, DialogResult.OK))
+                          Assert.DoesNotContain("30", Items(form))
+                          Assert.False(File.Exists(BatchDatabaseFile(30)))
+                          Assert.False(Directory.Exists(Path.Combine(UI.ServerPath, "Images", "0000001E")))
+                          Assert.False(Directory.Exists(Backup))
+                      End Sub)
+    End Sub
+
+    <Theory, InlineData(True), InlineData(False)>
+    Public Sub AFailedBatchIsKeptAndTheRunGoesOn(ByVal batchesInCatalog As Boolean)
+        UI.Run(batchesInCatalog, Sub()
+                                     If batchesInCatalog Then
+                                         ' Batch 28's class is missing, so its XML export fails.
+                                         CType(_BatchCatConnection, KfxConnection).Run("UPDATE Batch SET BatchDefID=9 WHERE BatchID=28;")
+                                     Else
+                                         File.Delete(BatchDatabaseFile(28))
+                                     End If
+                                     Directory.CreateDirectory(Backup)
+                                     Dim form As MainForm = UI.MainForm()
+                                     form.chkBackupBatchImages.Checked = True
+                                     form.txtBatchDatabaseFolder.Text = Backup
+                                     form.chkCreateBatchXMLFiles.Checked = True
+                                     form.rdoImageFolder.Checked = True
+                                     Tick(form, "28", "29")
+                                     Dim message As String = Process(form, DialogResult.OK).Single()
+                                     Assert.Contains("Batch ID: 28 - Exception", message)
+                                     Assert.DoesNotContain("Batch ID: 29", message)
+                                     Assert.Contains("28", Items(form))
+                                     Assert.DoesNotContain("29", Items(form))
+                                     Assert.Equal("Operation Completed", form.ToolStripStatusLabel1.Text)
+                                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WhileRunningTheFormIsLockedAndCancelStopsAfterTheCurrentBatch()
+        UI.Run(True, Sub()
+                         Dim form As MainForm = UI.MainForm()
+                         Tick(form, "26", "27", "28")
+                         form.ProcessToolStripMenuItem.PerformClick()
+                         Assert.False(form.TabControl1.Enabled)
+                         Assert.False(form.ProcessToolStripMenuItem.Enabled)
+                         form.Close()
+                         Assert.True(form.Visible)
+                         form.CancelToolStripMenuItem.PerformClick()
+                         UI.WaitFor(Function() form.ProcessToolStripMenuItem.Enabled)
+                         Assert.Equal("Operation aborted", form.ToolStripStatusLabel1.Text)
+                         Assert.Equal({"27", "28", "29", "30", "255"}, Items(form))
+                     End Sub)
     End Sub
 
 End Class
