@@ -1,5 +1,6 @@
 Imports System.IO
 Imports Kofax.KfxDb
+Imports App = KC_Batch_Removal_and_Export_Utility.My.MyProject
 Imports AppResources = KC_Batch_Removal_and_Export_Utility.My.Resources.Resources
 
 Public Class ProcessTests
@@ -138,15 +139,21 @@ Public Class ProcessTests
     Public Sub WhileRunningTheFormIsLockedAndCancelStopsAfterTheCurrentBatch()
         UI.Run(True, Sub()
                          Dim form As MainForm = UI.MainForm()
+                         form.FilterToolStripMenuItem.PerformClick()
+                         Dim find As FindAndSelect = App.Forms.FindAndSelect
                          Tick(form, "26", "27", "28")
                          form.ProcessToolStripMenuItem.PerformClick()
                          Assert.False(form.TabControl1.Enabled)
                          Assert.False(form.ProcessToolStripMenuItem.Enabled)
+                         Assert.False(find.cboQueue.Enabled)
                          form.Close()
+                         find.Close()
                          Assert.True(form.Visible)
+                         Assert.True(find.Visible)
                          form.CancelToolStripMenuItem.PerformClick()
                          UI.WaitFor(Function() form.ProcessToolStripMenuItem.Enabled)
                          Assert.Equal("Operation aborted", form.ToolStripStatusLabel1.Text)
+                         Assert.True(find.btnFind.Enabled)
                          Assert.Equal({"27", "28", "29", "30", "255"}, Items(form))
                      End Sub)
     End Sub

@@ -72,14 +72,17 @@ Friend Module UI
     End Sub
 
     ''' <summary>
-    ''' Runs action, answering every message box it shows with reply. Returns their texts.
+    ''' Runs action, answering every modal dialog it shows with reply, after running whileOpen.
+    ''' Returns their texts: a message box's message, else the dialog's caption.
     ''' </summary>
-    Public Function Answering(ByVal reply As DialogResult, ByVal action As Action) As List(Of String)
+    Public Function Answering(ByVal reply As DialogResult, ByVal action As Action, Optional ByVal whileOpen As Action = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Using timer As New Windows.Forms.Timer With {.Interval = 20}
             AddHandler timer.Tick, Sub()
-                                       For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-                                           texts.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
+                                       For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                           Dim message As Reflection.FieldInfo = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           texts.Add(If(message Is Nothing, box.Text, CStr(message.GetValue(box))))
+                                           If whileOpen IsNot Nothing Then whileOpen()
                                            box.DialogResult = reply
                                        Next
                                    End Sub
