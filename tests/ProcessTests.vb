@@ -5,10 +5,22 @@ Imports AppResources = KC_Batch_Removal_and_Export_Utility.My.Resources.Resource
 
 Public Class ProcessTests
 
-    Private ReadOnly Backup As String = Path.Combine(UI.ServerPath & "Backup")
+    Private ReadOnly Backup As String = UI.ServerPath & "Backup"
 
     Private Function Items(ByVal form As MainForm) As String()
         Return form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The main form set to back up into an empty Backup folder and write batch XML files.
+    ''' </summary>
+    Private Function BackingUp() As MainForm
+        If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
+        Dim form As MainForm = UI.MainForm()
+        form.chkBackupBatchImages.Checked = True
+        form.txtBatchDatabaseFolder.Text = Backup
+        form.chkCreateBatchXMLFiles.Checked = True
+        Return form
     End Function
 
     Private Sub Tick(ByVal form As MainForm, ParamArray ids As String())
@@ -27,12 +39,8 @@ Public Class ProcessTests
     <Theory, InlineData(True), InlineData(False)>
     Public Sub ProcessBacksUpExportsAndRemovesTheTickedBatches(ByVal batchesInCatalog As Boolean)
         UI.Run(batchesInCatalog, Sub()
-                                     If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
-                                     Dim form As MainForm = UI.MainForm()
-                                     form.chkBackupBatchImages.Checked = True
-                                     form.txtBatchDatabaseFolder.Text = Backup
+                                     Dim form As MainForm = BackingUp()
                                      form.chkBackupBatchDatabases.Checked = True
-                                     form.chkCreateBatchXMLFiles.Checked = True
                                      form.rdoImageFolder.Checked = True
                                      Tick(form, "26", "255")
                                      Dim messages As List(Of String) = Process(form, DialogResult.Yes)
@@ -51,9 +59,7 @@ Public Class ProcessTests
     <Fact>
     Public Sub ProcessChecksItsOptionsBeforeItStarts()
         UI.Run(True, Sub()
-                         If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
-                         Dim form As MainForm = UI.MainForm()
-                         form.chkBackupBatchImages.Checked = True
+                         Dim form As MainForm = BackingUp()
                          form.txtBatchDatabaseFolder.Text = ""
                          Tick(form, "26")
                          Assert.Equal({AppResources.PleaseSelectABackupFolder}, Process(form, DialogResult.OK))
@@ -62,7 +68,6 @@ Public Class ProcessTests
                          Assert.False(Directory.Exists(Backup))
                          Dim xmlFolder As String = Path.Combine(Backup, "xml")
                          Directory.CreateDirectory(Backup)
-                         form.chkCreateBatchXMLFiles.Checked = True
                          form.txtXMLCreateFolder.Text = xmlFolder
                          Assert.Equal({String.Format(AppResources.TheXMLAutoImportFolderX0DoesNotExistCreate, xmlFolder), String.Format(AppResources.ProcessNotPerformedSinceTheXMLAutoImportFo, xmlFolder)}, Process(form, DialogResult.No))
                          Assert.False(Directory.Exists(xmlFolder))
@@ -76,13 +81,9 @@ Public Class ProcessTests
     <Fact>
     Public Sub PreservedBatchesStayAndTheirXmlGoesToTheOtherFolder()
         UI.Run(True, Sub()
-                         If Directory.Exists(Backup) Then Directory.Delete(Backup, True)
-                         Dim xmlFolder As String = Path.Combine(Backup & "Xml")
+                         Dim xmlFolder As String = Backup & "Xml"
                          If Directory.Exists(xmlFolder) Then Directory.Delete(xmlFolder, True)
-                         Dim form As MainForm = UI.MainForm()
-                         form.chkBackupBatchImages.Checked = True
-                         form.txtBatchDatabaseFolder.Text = Backup
-                         form.chkCreateBatchXMLFiles.Checked = True
+                         Dim form As MainForm = BackingUp()
                          form.txtXMLCreateFolder.Text = xmlFolder
                          form.chkPreserveBatches.Checked = True
                          Tick(form, "27")
@@ -119,11 +120,8 @@ Public Class ProcessTests
                                      Else
                                          File.Delete(BatchDatabaseFile(28))
                                      End If
+                                     Dim form As MainForm = BackingUp()
                                      Directory.CreateDirectory(Backup)
-                                     Dim form As MainForm = UI.MainForm()
-                                     form.chkBackupBatchImages.Checked = True
-                                     form.txtBatchDatabaseFolder.Text = Backup
-                                     form.chkCreateBatchXMLFiles.Checked = True
                                      form.rdoImageFolder.Checked = True
                                      Tick(form, "28", "29")
                                      Dim message As String = Process(form, DialogResult.OK).Single()
