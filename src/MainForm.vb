@@ -239,8 +239,8 @@ Public Class MainForm
 	End Sub
 
 	''' <summary>
-	''' Reads the first row without checking for EOF. Returns "" when the query or the read fails,
-	''' and the caller cannot tell that apart from an empty ImageDir.
+	''' Reads the first row without checking for EOF. A failed query or read is logged and thrown
+	''' on, so the caller keeps the batch.
 	''' </summary>
 	Private Function GetBatchImageFolder(ByRef conn As IKfxConnection, ByVal id As Long) As String
 
@@ -253,6 +253,7 @@ Public Class MainForm
 						Return "" & dr.GetFieldValue(0)
 					Catch ex As Exception
 						My.Application.Log.WriteException(ex)
+						Throw
 					End Try
 				Finally
 					dr.CloseReader()
@@ -260,6 +261,7 @@ Public Class MainForm
 				dr = Nothing
 			Catch ex As Exception
 				My.Application.Log.WriteException(ex)
+				Throw
 			End Try
 
 			Return ""

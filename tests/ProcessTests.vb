@@ -130,6 +130,15 @@ Public Class ProcessTests
                                      Assert.Contains("28", Items(form))
                                      Assert.DoesNotContain("29", Items(form))
                                      Assert.Equal("Operation Completed", form.ToolStripStatusLabel1.Text)
+                                     ' Without its Batch row batch 30's image folder can't be read, so it is kept.
+                                     Dim batch30 As KfxConnection = If(batchesInCatalog, CType(_BatchCatConnection, KfxConnection), New KfxConnection(BatchDatabaseFile(30)))
+                                     batch30.Open()
+                                     batch30.Run("DELETE FROM Batch WHERE BatchID=30;")
+                                     If Not batchesInCatalog Then batch30.Close()
+                                     form.chkCreateBatchXMLFiles.Checked = False
+                                     Tick(form, "30")
+                                     Assert.Contains("Batch ID: 30 - ", Process(form, DialogResult.OK).Single())
+                                     Assert.Contains("30", Items(form))
                                  End Sub)
     End Sub
 
