@@ -4,6 +4,10 @@
 ''' </summary>
 Public Class FindAndSelect
 
+    ' Load adds these to MainForm's events, and FormClosed takes the same ones off again.
+    Private ReadOnly ReloadOptionsHandler As MainForm.UpdatedBatchListEventHandler = Sub() ReloadOptions()
+    Private ReadOnly EnabledControlsHandler As MainForm.EnabledControlsEventHandler = AddressOf EnabledControls
+
     ''' <summary>
     ''' The btnFind state also decides whether this form may close, so leaving it disabled blocks
     ''' closing. Returns b unchanged.
@@ -89,16 +93,21 @@ Public Class FindAndSelect
         Return
     End Sub
 
+    Private Sub FindAndSelect_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler MainForm.UpdatedBatchList, ReloadOptionsHandler
+        RemoveHandler MainForm.EnabledControls, EnabledControlsHandler
+    End Sub
+
     Private Sub FindAndSelect_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
 
         ' Fill the lists once now. Later refreshes come from MainForm.UpdatedBatchList.
         ReloadOptions()
 
         'handle updating the option lists
-        AddHandler MainForm.UpdatedBatchList, Sub() ReloadOptions()
+        AddHandler MainForm.UpdatedBatchList, ReloadOptionsHandler
 
         'handle controls during FileSystemWatcher event
-        AddHandler MainForm.EnabledControls, AddressOf EnabledControls
+        AddHandler MainForm.EnabledControls, EnabledControlsHandler
 
         Return
     End Sub
@@ -173,10 +182,11 @@ Public Class FindAndSelect
             End If
 
             ' Only one of the three date blocks runs, depending on which pickers are ticked. Both
-            ' bounds are inclusive. A column 5 value that Date.Parse cannot read throws and stops
-            ' the loop, and rows already processed keep their changes.
+            ' bounds are inclusive and take in the whole day, whatever time the picker holds. A
+            ' column 5 value that Date.Parse cannot read throws and stops the loop, and rows
+            ' already processed keep their changes.
             If Me.dtStart.Checked AndAlso Not Me.dtEnd.Checked Then
-                If Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtStart.Value) >= 0 Then
+                If Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtStart.Value.Date) >= 0 Then
                     bSelectBatch = True
                 Else
                     'if AND is enabled then we'll deselect this item if one criteria is not met
@@ -185,7 +195,7 @@ Public Class FindAndSelect
             End If
 
             If Me.dtEnd.Checked AndAlso Not Me.dtStart.Checked Then
-                If Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtEnd.Value) <= 0 Then
+                If Date.Compare(Date.Parse(oItem.SubItems(5).Text).Date, dtEnd.Value.Date) <= 0 Then
                     bSelectBatch = True
                 Else
                     'if AND is enabled then we'll deselect this item if one criteria is not met
@@ -194,7 +204,7 @@ Public Class FindAndSelect
             End If
 
             If Me.dtStart.Checked AndAlso Me.dtEnd.Checked Then
-                If Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtEnd.Value) <= 0 AndAlso Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtStart.Value) >= 0 Then
+                If Date.Compare(Date.Parse(oItem.SubItems(5).Text).Date, dtEnd.Value.Date) <= 0 AndAlso Date.Compare(Date.Parse(oItem.SubItems(5).Text), dtStart.Value.Date) >= 0 Then
                     bSelectBatch = True
                 Else
                     'if AND is enabled then we'll deselect this item if one criteria is not met

@@ -79,10 +79,17 @@ Public Class SelectionTests
                          find.rdoAnd.Checked = True
                          find.cboQueue.Text = ""
                          find.cboStatus.Text = ""
-                         find.dtStart.Value = #11/2/2026 9:30:00 AM#
+                         ' Each bound takes in its whole day, whatever time of day the picker holds.
+                         find.dtStart.Value = #12/1/2026 11:00:00 PM#
                          find.dtStart.Checked = True
-                         find.dtEnd.Value = #12/10/2026 4:45:00 PM#
+                         Assert.Equal({"27", "29", "255"}, Search(DialogResult.Yes))
+                         find.dtStart.Checked = False
+                         find.dtEnd.Value = #10/15/2026 1:00:00 AM#
                          find.dtEnd.Checked = True
+                         Assert.Equal({"28", "30"}, Search(DialogResult.Yes))
+                         find.dtStart.Value = #11/2/2026 11:00:00 PM#
+                         find.dtStart.Checked = True
+                         find.dtEnd.Value = #12/10/2026 1:00:00 AM#
                          Assert.Equal({"26", "27", "29"}, Search(DialogResult.Yes))
                      End Sub)
     End Sub
