@@ -367,7 +367,7 @@ Module BatchXMLGenerator
                     If (bReleaseOriginalFileName) Then
                         If (If(PT.OriginalFileName, "").Length > 0) Then
                             Dim strFn As String = If(PT.OriginalFileName, "")
-                            If strFn.Length > 0 Then
+                            If If(PT.Extension, "").Length > 0 Then
                                 strFn = strFn & "." & PT.Extension
                             Else
                                 strFn = strFn & ".TIF"

@@ -25,7 +25,7 @@ Public Class DisposableTrace : Implements IDisposable
             strTab += vbTab
         Next i
 
-        My.Application.Log.WriteEntry(st, TraceEventType.Verbose)
+        My.Application.Log.WriteEntry(strTab & st, TraceEventType.Verbose)
     End Sub
 
     <DebuggerStepThrough()> Public Shared Sub WriteException(ByVal ex As Exception)
