@@ -21,6 +21,13 @@ Partial Class MyApplication
         End Get
     End Property
 
+    ''' <summary>
+    ''' Nothing else closes the shared Log, so its last entries would stay in the write buffer.
+    ''' </summary>
+    Private Sub CloseSharedLog(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
+        SharedLog.DefaultFileLogWriter.Close()
+    End Sub
+
     Public Property BatchCatConnection As Kofax.IKfxDb.IKfxConnection
         Get
             ' Opens only a connection this getter creates. One assigned through the setter or in
