@@ -160,18 +160,18 @@ Public Class MainForm
 
 			' Only processes with AdminID=0 and WorkflowAgent=0 become groups, in DisplayOrder
 			' order.
-			Dim drOwners As IKfxDataReader = My.Application.BatchCatConnection.GetDataReader("SELECT ProcessID, Name, DisplayOrder, AdminID, WorkflowAgent FROM Processes WHERE AdminID=0 AND WorkflowAgent=0 ORDER BY DisplayOrder;")
+			Dim drProcesses As IKfxDataReader = My.Application.BatchCatConnection.GetDataReader("SELECT ProcessID, Name, DisplayOrder, AdminID, WorkflowAgent FROM Processes WHERE AdminID=0 AND WorkflowAgent=0 ORDER BY DisplayOrder;")
 			Try
-				While Not drOwners.IsEOF()
+				While Not drProcesses.IsEOF()
 					' Groups are keyed by ProcessID text so that each batch row below can find its
 					' group and queue name.
-					Me.ListView1.Groups.Add("" & drOwners.GetFieldValue(0), "" & drOwners.GetFieldValue(1))
-					drOwners.MoveNextRow()
+					Me.ListView1.Groups.Add("" & drProcesses.GetFieldValue(0), "" & drProcesses.GetFieldValue(1))
+					drProcesses.MoveNextRow()
 				End While
 			Finally
-				drOwners.CloseReader()
+				drProcesses.CloseReader()
 			End Try
-			drOwners = Nothing
+			drProcesses = Nothing
 
 			Dim dr As IKfxDataReader = My.Application.BatchCatConnection.GetDataReader("SELECT ExternalBatchID, BatchName, ProcessID, State, ClassName, CreationDate FROM BatchCatalog;")
 			Try
@@ -345,7 +345,7 @@ Public Class MainForm
 				My.Application.Log.WriteEntry(My.Resources.Resources.BatchX0CouldNotBeDeletedNormallyPerforming, TraceEventType.Information)
 
 				Try
-					Dim bGUID As String = ""
+					Dim sBatchGUID As String = ""
 
 					' The GUID has to be read before the BatchCatalog row is deleted below. Once
 					' that row is gone it cannot be read, and the AcisRTransfer and AcisCTransfer
@@ -353,7 +353,7 @@ Public Class MainForm
 					Dim dr As IKfxDataReader = My.Application.BatchCatConnection.GetDataReader("SELECT BatchGUID FROM BatchCatalog WHERE ExternalBatchID=" & id.ToString & ";")
 					Try
 						Try
-							bGUID = dr.GetFieldValue(0).ToString & ""
+							sBatchGUID = dr.GetFieldValue(0).ToString & ""
 						Catch exec As Exception
 							My.Application.Log.WriteException(exec)
 						End Try
@@ -368,9 +368,9 @@ Public Class MainForm
 					My.Application.BatchCatConnection.Execute("DELETE FROM Batch WHERE BatchID=" & id.ToString & ";", False)
 					' With no GUID, the transfer tables are left as they are and only a log entry
 					' records it.
-					If bGUID <> "" Then
-						My.Application.BatchCatConnection.Execute("DELETE FROM AcisRTransfer WHERE TID='" & bGUID & "';", False)
-						My.Application.BatchCatConnection.Execute("DELETE FROM AcisCTransfer WHERE TID='" & bGUID & "';", False)
+					If sBatchGUID <> "" Then
+						My.Application.BatchCatConnection.Execute("DELETE FROM AcisRTransfer WHERE TID='" & sBatchGUID & "';", False)
+						My.Application.BatchCatConnection.Execute("DELETE FROM AcisCTransfer WHERE TID='" & sBatchGUID & "';", False)
 					Else
 						My.Application.Log.WriteEntry(My.Resources.Resources.UnableToObtainBatchGUIDKCNSTablesNotCleare)
 					End If
