@@ -129,7 +129,7 @@ Module BatchXMLGenerator
 
             '------------ Batch
             Dim dataReader As Kofax.IKfxDb.IKfxDataReader = Nothing
-            Dim lngBatchCatID As Int64 = 0
+            Dim lngBatchDefID As Int64 = 0
             ' The BatchDefID read here chooses the batch class row read next. If it cannot be
             ' parsed, the whole export is aborted.
             dataReader = DBConn.GetDataReader("SELECT Name, Description, Priority, BatchDefID FROM Batch WHERE BatchID=" & CurrentBatchID & ";")
@@ -151,7 +151,7 @@ Module BatchXMLGenerator
                 Catch ex As Exception
                     Batch.SetAttribute("Priority", Nothing)
                 End Try
-                lngBatchCatID = Int64.Parse(dataReader.GetFieldValue(3).ToString)
+                lngBatchDefID = Int64.Parse(dataReader.GetFieldValue(3).ToString)
             Catch ex As Exception
                 DisposableTrace.WriteException(ex)
                 Throw
@@ -163,7 +163,7 @@ Module BatchXMLGenerator
             DisposableTrace.WriteEntry(My.Resources.ReadingBatchDefDataMessage)
             ' Reset before the query so a value from an earlier batch never carries over.
             bReleaseOriginalFileName = False
-            dataReader = DBConn.GetDataReader("SELECT Name, ReleaseOriginalFileNames FROM BatchDef WHERE BatchDefID=" & lngBatchCatID & ";")
+            dataReader = DBConn.GetDataReader("SELECT Name, ReleaseOriginalFileNames FROM BatchDef WHERE BatchDefID=" & lngBatchDefID & ";")
             Try
                 Batch.SetAttribute("BatchClassName", dataReader.GetFieldValue(0))
                 bReleaseOriginalFileName = False
@@ -462,38 +462,38 @@ Module BatchXMLGenerator
     ''' </summary>
     Private Function GetTableFields(Optional ByVal FolderID As Int64 = 0, Optional ByVal DocumentID As Int64 = 0) As Xml.XmlElement
         Using dt As New DisposableTrace
-            Dim TBL As Xml.XmlElement = oXMLDoc.CreateElement("Tables")
+            Dim xTables As Xml.XmlElement = oXMLDoc.CreateElement("Tables")
             Dim xTable As Xml.XmlElement = Nothing
             Dim xTableRows As Xml.XmlElement = Nothing
             Dim xTableRow As Xml.XmlElement = Nothing
             Dim xIndexFields As Xml.XmlElement = Nothing
-            Dim CT As String = ""
+            Dim sCurrentTable As String = ""
             ' -1 ensures the first row, even row 0, opens a new TableRow.
-            Dim CR As Int64 = -1
+            Dim lngCurrentRow As Int64 = -1
             For Each tf As XPTableField In TableFields
                 If (tf.FolderID = FolderID And tf.DocID = DocumentID) Then
                     DisposableTrace.WriteEntry("FolderID / DocID equivalent")
                     ' A table change is detected by name. If two tables with the same name appear
                     ' back to back, they merge into one Table element.
-                    If Not tf.TableName = CT Then
+                    If Not tf.TableName = sCurrentTable Then
                         DisposableTrace.WriteEntry("New Table")
                         xTable = oXMLDoc.CreateElement("Table")
                         xTableRows = oXMLDoc.CreateElement("TableRows")
-                        TBL.AppendChild(xTable)
+                        xTables.AppendChild(xTable)
                         xTable.AppendChild(xTableRows)
-                        CT = tf.TableName
+                        sCurrentTable = tf.TableName
                         ' Reset so a new table always starts with a new row, even when its first
                         ' row number equals the last row of the previous table.
-                        CR = -1
-                        xTable.SetAttribute("Name", CT)
+                        lngCurrentRow = -1
+                        xTable.SetAttribute("Name", sCurrentTable)
                     End If
-                    If (tf.RowNumber <> CR) Then
+                    If (tf.RowNumber <> lngCurrentRow) Then
                         DisposableTrace.WriteEntry("New Row")
                         xTableRow = oXMLDoc.CreateElement("TableRow")
                         xTableRows.AppendChild(xTableRow)
                         xIndexFields = oXMLDoc.CreateElement("IndexFields")
                         xTableRow.AppendChild(xIndexFields)
-                        CR = tf.RowNumber
+                        lngCurrentRow = tf.RowNumber
                     End If
 
                     Dim xIndexField As Xml.XmlElement = oXMLDoc.CreateElement("IndexField")
@@ -503,8 +503,8 @@ Module BatchXMLGenerator
                 End If
             Next
             ' Writes the whole table XML, including values, to the trace for every call.
-            DisposableTrace.WriteEntry("Table XML: " + TBL.OuterXml.ToString())
-            Return TBL
+            DisposableTrace.WriteEntry("Table XML: " + xTables.OuterXml)
+            Return xTables
         End Using
     End Function
 
@@ -577,17 +577,17 @@ Module BatchXMLGenerator
     ''' </summary>
     Private Function GetIndexFields(Optional ByVal FolderID As Int64 = 0, Optional ByVal DocumentID As Int64 = 0) As Xml.XmlElement
         Using et As New DisposableTrace
-            Dim IFD As Xml.XmlElement
-            IFD = oXMLDoc.CreateElement("IndexFields")
+            Dim xIndexFields As Xml.XmlElement
+            xIndexFields = oXMLDoc.CreateElement("IndexFields")
             For Each xpI As XPIndexField In IndexFields
                 If ((DocumentID <> 0 And xpI.DocumentID = DocumentID) Or (FolderID <> 0 And xpI.FolderID = FolderID)) Then
-                    Dim IF2 As Xml.XmlElement = oXMLDoc.CreateElement("IndexField")
-                    IF2.SetAttribute("Name", xpI.Name)
-                    IF2.SetAttribute("Value", xpI.Value)
-                    IFD.AppendChild(IF2)
+                    Dim xIndexField As Xml.XmlElement = oXMLDoc.CreateElement("IndexField")
+                    xIndexField.SetAttribute("Name", xpI.Name)
+                    xIndexField.SetAttribute("Value", xpI.Value)
+                    xIndexFields.AppendChild(xIndexField)
                 End If
             Next
-            Return IFD
+            Return xIndexFields
         End Using
     End Function
 
@@ -629,17 +629,17 @@ Module BatchXMLGenerator
     Private Function GetDocumentCSS(ByVal DocumentID As Int32) As Xml.XmlElement
         Using dt As New DisposableTrace
             If (Global_Items.bExportCSS) Then
-                Dim xDoc As Xml.XmlElement = oXMLDoc.CreateElement("CustomStorageStrings")
+                Dim cssElement As Xml.XmlElement = oXMLDoc.CreateElement("CustomStorageStrings")
                 For Each DSCSS As XPDocumentCSS In DocumentCSS
                     If (DocumentID = DSCSS.DocumentID) Then
-                        Dim strValue As Xml.XmlElement = oXMLDoc.CreateElement("CustomStorageString")
-                        strValue.SetAttribute("Name", DSCSS.Name)
-                        strValue.SetAttribute("Value", DSCSS.Value)
-                        xDoc.AppendChild(strValue)
+                        Dim cssString As Xml.XmlElement = oXMLDoc.CreateElement("CustomStorageString")
+                        cssString.SetAttribute("Name", DSCSS.Name)
+                        cssString.SetAttribute("Value", DSCSS.Value)
+                        cssElement.AppendChild(cssString)
                     End If
                 Next
-                If xDoc.ChildNodes.Count > 0 Then
-                    Return xDoc
+                If cssElement.ChildNodes.Count > 0 Then
+                    Return cssElement
                 Else
                     Return Nothing
                 End If
